@@ -1,0 +1,20 @@
+Imports System
+Imports Blackbaud.AppFx
+Imports Blackbaud.AppFx.WebAPI
+Imports System.Xml.Serialization
+Imports Blackbaud.AppFx.XmlTypes
+Imports FirstClassLibrary.AddForms.ImportProcess.ImportProcessFromBatchTemplateAddFormEnums
+
+Namespace AddForms.ImportProcess.ImportProcessFromBatchTemplateAddFormEnums
+
+''' <summary>
+''' Values run 0 to 3 in declaration order; an unset field is 0, which is Do_Nothing.
+''' </summary>
+Public Enum BATCHCOMMITOPTION
+	[Do_Nothing]
+	[Validate_New_Batches_But_Do_Not_Commit_Any_Records]
+	[Commit_Batches_If_They_Have_No_Batch_Exceptions]
+	[Commit_All_Valid_Rows_From_New_Batches]
+End Enum
+
+End Namespace

@@ -314,6 +314,40 @@ Public Function EditConstituentBatchTemplateDelphi(ByVal TemplateGuid As String,
     End Try
 End Function
 ''' <summary>
+''' Loads the full field layout of the batch type and keeps the CR-separated fields, matched
+''' case-insensitively by ID and in the order listed; an empty list keeps every field. merges is
+''' set to the kept field IDs, CR-separated.
+''' </summary>
+Private Function AddFieldsToBatch(ByVal batchTypeId As String, ByVal fields As String, ByRef merges As String) As String
+    Dim layout As XDocument = XDocument.Parse(AddForms.BatchInstance.BatchDesignAddForm.LoadData(XService, batchTypeId).BATCHFIELDS)
+    Dim typeFields As List(Of XElement) = layout.Root.Elements().ToList()
+    Dim kept As New List(Of XElement)
+
+    If fields = String.Empty Then
+        kept.AddRange(typeFields)
+    Else
+        For Each field As String In fields.Split(CChar(vbCr))
+            kept.AddRange(typeFields.Where(Function(f) String.Equals(CStr(f.Attribute("ID")), field, StringComparison.OrdinalIgnoreCase)))
+        Next
+    End If
+
+    layout.Root.ReplaceNodes(kept)
+    merges = String.Join(vbCr, kept.Select(Function(f) CStr(f.Attribute("ID"))))
+    Return layout.Root.ToString(SaveOptions.DisableFormatting)
+End Function
+
+''' <summary>
+''' The ID of the numbering scheme named so, case-insensitively; the last match wins, and no
+''' match gives Nothing.
+''' </summary>
+Private Function GetBatchNumberScheme(ByVal name As String) As Nullable(Of Guid)
+    GetBatchNumberScheme = Nothing
+    For Each row As DataLists.TopLevel.BatchNumberingSchemeListRow In DataLists.TopLevel.BatchNumberingSchemeList.GetRows(XService)
+        If row.NAME.ToUpper = name.ToUpper Then GetBatchNumberScheme = row.ID
+    Next
+End Function
+
+''' <summary>
 ''' Returns CR-separated lines of "CODE^Country - ID", including inactive countries. On failure
 ''' the text is "**" plus the error message, so callers must check for that prefix. With no rows
 ''' the result is Nothing.

@@ -256,13 +256,13 @@ Public NotInheritable Class ImportProcessAddFormData
             ' returns an empty string.
             Dim id As Integer = CInt(Me.BATCHCOMMITOPTION)
             Select Case id
-                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.DoNothing
+                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.Do_Nothing
                     Return "Do nothing"
-                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.ValidateNewBatchesButdonotCommitanyrecords
+                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.Validate_New_Batches_But_Do_Not_Commit_Any_Records
                     Return "Validate new batches but do not commit any records"
-                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.CommitbatchesiftheyhavenobatchexceptionsAllbatchexceptionsareresovled
+                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.Commit_Batches_If_They_Have_No_Batch_Exceptions
                     Return "Commit batches if they have no batch exceptions"
-                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.CommitallvalidrowsfromnewbatchesAllbatchexceptionsareresovled
+                Case ImportProcessAddFormEnums.BATCHCOMMITOPTION.Commit_All_Valid_Rows_From_New_Batches
                     Return "Commit all valid rows from new batches"
                 Case Else
                     Return String.Empty

@@ -9,56 +9,6 @@ Imports ADF = Blackbaud.AppFx.DataListUtility
 
 Namespace EditForms.Batch
 	''' <summary>
-	''' Web utility class for this form. Its shared members build a load request for the form's spec
-	''' ID and fetch the values into a BatchCommitProcessParameterEditForm4Data.
-	''' </summary>
-	<CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
-	Public NotInheritable Class BatchCommitProcessParameterEditForm4
-
-		''' <summary>
-		''' This spec ID is used by CreateLoadRequest and, through the bcppef alias, by the data
-		''' class's DataFormInstanceID, so the loader and the data object always report the same
-		''' form.
-		''' </summary>
-		Private Shared ReadOnly _specId As Guid
-
-		Private Sub New()
-			' Prevent creating class instances.
-		End Sub
-
-		''' <summary />
-		Public Shared ReadOnly Property SpecId() As Guid
-			Get
-				Return _specId
-			End Get
-		End Property
-
-		''' <summary />
-		Public Shared Function CreateLoadRequest(ByVal provider As AppFxWebServiceProvider) As WebAPI.ServiceProxy.DataFormLoadRequest
-			' Every request built here targets _specId. The record to load is not set here; the
-			' caller fills it in afterwards.
-			Return Blackbaud.AppFx.WebAPI.DataFormServices.CreateDataFormLoadRequest(provider, _specId)
-		End Function
-
-		''' <summary />
-		Public Shared Function LoadData(ByVal provider As AppFxWebServiceProvider, ByVal recordID As String) As BatchCommitProcessParameterEditForm4Data
-			' The request is built first so RecordID can be set on it. Use the other overload when
-			' a caller must prepare more than the record ID.
-			Dim req As WebAPI.ServiceProxy.DataFormLoadRequest = CreateLoadRequest(provider)
-			req.RecordID = recordID
-			Return LoadData(provider, req)
-		End Function
-
-		''' <summary />
-		Public Shared Function LoadData(ByVal provider As AppFxWebServiceProvider, ByVal request As WebAPI.ServiceProxy.DataFormLoadRequest) As BatchCommitProcessParameterEditForm4Data
-			' The web-service call is made here. This class adds no checks on the request or on
-			' the reply.
-			Return Blackbaud.AppFx.WebAPI.DataFormServices.GetFormData(Of BatchCommitProcessParameterEditForm4Data)(provider, request)
-		End Function
-
-	End Class
-
-	''' <summary>
 	''' Data object holding one property per form field. SetValues fills it and ToDataFormItem turns
 	''' it back into a DataFormItem. A property that is Nothing was never loaded or set, which is
 	''' distinct from False or an empty string.

@@ -219,7 +219,7 @@ Namespace EditForms.Batch
             else
               ' TryCast only unboxes an exact Integer. For example, a boxed Integer 12 gives 12,
               ' but a boxed Long 12 gives Nothing and clears the property.
-              Me.PROJECTEDNUMBEROFRECORDS = TryCast(_val, System.Nullable(Of Integer))
+              Me.PROJECTEDNUMBEROFRECORDS = If(TypeOf _val Is Integer, CType(_val, Integer?), Nothing)
             End If
           End If
         End If
@@ -238,7 +238,7 @@ Namespace EditForms.Batch
               Me.PROJECTEDTOTALAMOUNT = Blackbaud.AppFx.DataListUtility.DataListStringValueToDec(CStr(_val))
             else
               ' As above, only a boxed Decimal survives; a boxed Double 10.5 gives Nothing.
-              Me.PROJECTEDTOTALAMOUNT = TryCast(_val, System.Nullable(Of Decimal))
+              Me.PROJECTEDTOTALAMOUNT = If(TypeOf _val Is Decimal, CType(_val, Decimal?), Nothing)
             End If
           End If
         End If
@@ -555,7 +555,7 @@ Namespace EditForms.Batch
             else
               ' TryCast only unboxes an exact Integer; any other numeric type gives Nothing and
               ' clears the property.
-              Me.TEMPLATEUSECODE = TryCast(_val, System.Nullable(Of Integer))
+              Me.TEMPLATEUSECODE = If(TypeOf _val Is Integer, CType(_val, Integer?), Nothing)
             End If
           End If
         End If

@@ -18,7 +18,7 @@ Namespace AddForms.Batch
 		''' <summary>
 		''' ID of the form specification that was used to generate this code.
 		''' </summary>
-		Private Shared ReadOnly _specId As Guid
+		Private Shared ReadOnly _specId As Guid = New Guid("eeb90bf1-2a01-4355-a110-e8f1c14375ef")
 
 		''' <summary>
 		''' ID of the form specification that was used to generate this code.

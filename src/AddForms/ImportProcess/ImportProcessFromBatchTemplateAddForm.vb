@@ -5,7 +5,7 @@ Imports Blackbaud.AppFx.WebAPI.ServiceProxy
 Namespace AddForms.ImportProcess
 <GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")>  _
 Public NotInheritable Class ImportProcessFromBatchTemplateAddForm
-    Private Shared ReadOnly _specId As System.Guid
+    Private Shared ReadOnly _specId As System.Guid = New System.Guid("f37341d4-87b8-49af-845c-5b481c0fe1d1")
     
     Private Sub New()
         

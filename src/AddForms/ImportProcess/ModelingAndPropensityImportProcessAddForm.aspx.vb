@@ -16,7 +16,7 @@ Namespace AddForms.ImportProcess
     ''' Identifies the add form spec. Every load request made here and the data class's
     ''' DataFormInstanceID use this value.
     ''' </summary>
-    Private Shared ReadOnly _specId As Guid
+    Private Shared ReadOnly _specId As Guid = New Guid("3db9c016-bf5b-42fe-9114-e9dc00484679")
 
     ''' <summary>
     ''' This is private so that only the shared members are used and the class is never

@@ -14,12 +14,12 @@ Public NotInheritable Class BatchTemplateList
 	''' List specification ID passed to every request this class creates and to the row column
 	''' check.
 	''' </summary>
-	Private Shared ReadOnly _specId As Guid
+	Private Shared ReadOnly _specId As Guid = New Guid("d68a12d1-d9ab-4af9-8b02-00e1e9ee6b66")
 	''' <summary>
 	''' Factory that GetRows hands to DataListServices to build a BatchTemplateListRow from each
 	''' row's string values. Its type matches CreateListRow.
 	''' </summary>
-	Private Shared ReadOnly _rowFactoryDelegate As DataListRowFactoryDelegate(Of BatchTemplateListRow)
+	Private Shared ReadOnly _rowFactoryDelegate As DataListRowFactoryDelegate(Of BatchTemplateListRow) = AddressOf CreateListRow
 
 	''' <summary>
 	''' Private so the class is never instantiated; it only exposes shared members.

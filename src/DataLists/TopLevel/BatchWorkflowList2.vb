@@ -14,12 +14,12 @@ Public NotInheritable Class BatchWorkflowList2
 	''' List specification ID passed to every request this class creates and to the row column
 	''' check.
 	''' </summary>
-	Private Shared ReadOnly _specId As Guid
+	Private Shared ReadOnly _specId As Guid = New Guid("a6c7601f-e436-4bae-8776-35c30e27936c")
 	''' <summary>
 	''' Factory that GetRows hands to DataListServices to build a BatchWorkflowList2Row from each
 	''' row's values.
 	''' </summary>
-	Private Shared ReadOnly _rowFactoryDelegate As DataListRowFactoryDelegate(Of BatchWorkflowList2Row)
+	Private Shared ReadOnly _rowFactoryDelegate As DataListRowFactoryDelegate(Of BatchWorkflowList2Row) = AddressOf CreateListRow
 
 	''' <summary>
 	''' Private so the class is never instantiated; it only exposes shared members.

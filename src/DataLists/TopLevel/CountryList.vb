@@ -14,12 +14,12 @@ Public NotInheritable Class CountryList
 	''' List specification ID passed to every request this class creates and to the row column
 	''' check.
 	''' </summary>
-	Private Shared ReadOnly _specId As Guid
+	Private Shared ReadOnly _specId As Guid = New Guid("5deda405-a746-478e-87a2-aad87b6c50f6")
 	''' <summary>
 	''' Factory that GetRows hands to DataListServices to build a CountryListRow from each row's
 	''' values.
 	''' </summary>
-	Private Shared ReadOnly _rowFactoryDelegate As DataListRowFactoryDelegate(Of CountryListRow)
+	Private Shared ReadOnly _rowFactoryDelegate As DataListRowFactoryDelegate(Of CountryListRow) = AddressOf CreateListRow
 
 	''' <summary>
 	''' Private so the class is never instantiated; it only exposes shared members.

@@ -17,7 +17,7 @@ Public NotInheritable Class Batch
     ''' BatchData.DataFormInstanceID. It is Shared ReadOnly, so only a shared initializer or shared
     ''' constructor of this class can set it.
     ''' </summary>
-    Private Shared ReadOnly _specId As Guid
+    Private Shared ReadOnly _specId As Guid = New Guid("e68da4c3-1d56-421f-ba9e-7ea01897e8c1")
 
     ''' <summary>
     ''' Private so the class is never instantiated; it only exposes shared members.

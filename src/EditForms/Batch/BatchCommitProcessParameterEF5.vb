@@ -21,7 +21,7 @@ Namespace EditForms.Batch
 		''' class's DataFormInstanceID, so the request and the data object always report the same
 		''' form.
 		''' </summary>
-		Private Shared ReadOnly _specId As Guid
+		Private Shared ReadOnly _specId As Guid = New Guid("9eeb15a5-9f54-4dfc-a87f-12951add9df5")
 
 		Private Sub New()
 			' Prevent creating class instances.

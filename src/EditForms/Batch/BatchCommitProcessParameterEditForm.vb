@@ -16,7 +16,7 @@ Public NotInheritable Class BatchCommitProcessParameterEditForm
     ''' Specification ID used by every load request this class builds and by
     ''' BatchCommitProcessParameterEditFormData.DataFormInstanceID.
     ''' </summary>
-    Private Shared ReadOnly _specId As Guid
+    Private Shared ReadOnly _specId As Guid = New Guid("d2708206-2c63-4ac7-a51e-191913337b46")
 
     ''' <summary>
     ''' Private so the class is never instantiated; it only exposes shared members.

@@ -338,7 +338,7 @@ Namespace EditForms.Batch
     ''' BatchFieldOptionsEditFormData.DataFormInstanceID returns it, so both classes always name the
     ''' same form.
     ''' </summary>
-    Private Shared ReadOnly _specId As System.Guid
+    Private Shared ReadOnly _specId As System.Guid = New System.Guid("9c9f3bf2-37d4-4fe9-a418-d9735dfb2970")
 
     ''' <summary>
     ''' Private so the class cannot be instantiated; it only groups shared load helpers.
@@ -591,7 +591,7 @@ Namespace EditForms.Batch
     ''' Returned by BatchFormEntryDataFormData.DataFormInstanceID, so both classes name the same
     ''' form.
     ''' </summary>
-    Private Shared ReadOnly _specId As System.Guid
+    Private Shared ReadOnly _specId As System.Guid = New System.Guid("b49e6592-da05-4c5a-ae2b-b7df321e9a6a")
 
     ''' <summary>
     ''' Private so only the shared members are usable.
@@ -728,7 +728,7 @@ Namespace EditForms.Batch
     ''' <summary>
     ''' Used by the shared load helpers below to choose which form the service loads.
     ''' </summary>
-    Private Shared ReadOnly _specId As System.Guid
+    Private Shared ReadOnly _specId As System.Guid = New System.Guid("1e4a21e2-2a29-44ab-8f65-83f3037c98f8")
 
     ''' <summary>
     ''' Private so only the shared members are usable.

@@ -460,7 +460,7 @@ Namespace EditForms.ImportProcess
     <GeneratedCode("BBMetalWeb", "2011.8.2.0")> _
     Public NotInheritable Class ModelingAndPropensityImportProcessEditForm
 
-        Private Shared ReadOnly _specId As Guid
+        Private Shared ReadOnly _specId As Guid = New Guid("49f40b8e-ef5f-41ef-b468-31eacf45074c")
 
         ''' <summary>
         ''' This class only holds shared members, so it is never instantiated.

@@ -6,7 +6,7 @@ Namespace EditForms.ImportProcess
     <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
     Public NotInheritable Class RE7IntegrationGivingSummaryImportProcessEditForm
         
-        Private Shared ReadOnly _specId As Guid
+        Private Shared ReadOnly _specId As Guid = New Guid("5f48ee5c-3133-430c-b3ad-6220745a3109")
         
         Private Sub New()
             'this class is not created or extended. it just holds static items

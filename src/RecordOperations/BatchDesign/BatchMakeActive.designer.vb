@@ -6,7 +6,7 @@ Namespace RecordOperations.BatchDesign
     <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
     Public NotInheritable Class BatchMakeActive
         
-        Private Shared _specId As Guid
+        Private Shared _specId As Guid = New Guid("9d2a94d0-8c79-4637-a364-375d6e467497")
         
         Private Sub New()
             'this class is not created or extended. it just holds static items

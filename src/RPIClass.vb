@@ -469,6 +469,7 @@ Function ValidateXML(ByVal xmlFile As String, ByVal xsdFile As String, ByRef xml
     XmlSetting.XmlResolver = Nothing
     XmlSetting.Load(xmlFile)
     XmlSetting.Schemas.Add("", xsdFile)
+    xmlError = String.Empty
     Dim eventHandler As ValidationEventHandler = New ValidationEventHandler(AddressOf ValidationEventHandler)
     XmlSetting.Validate(eventHandler)
     xmlLoadError = xmlError
@@ -558,6 +559,8 @@ Private Sub UploadFile(ByVal sourceFileName As String, ByVal svc As ServiceProxy
     ' Upload the file by reading it block by block and posting it.
 
     Dim i As Integer
+    Dim Part As Integer = 0
+    Dim TotalParts As Integer
     Dim FileStream As FileStream = Nothing
     Dim buffer() As Byte
 
@@ -566,6 +569,8 @@ Private Sub UploadFile(ByVal sourceFileName As String, ByVal svc As ServiceProxy
         ' Get an IO stream to the file.
 
         FileStream = New System.IO.FileStream(sourceFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 8192, System.IO.FileOptions.SequentialScan)
+
+        TotalParts = CInt(Math.Ceiling(FileStream.Length / BufferSize))
 
         ' Create an input buffer.
 
@@ -615,6 +620,8 @@ Private Sub UploadFile(ByVal sourceFileName As String, ByVal svc As ServiceProxy
                 ' Upload the block.
 
                 WebClient.UploadData(TargetUri, buffer)
+                Part += 1
+                RaiseEvent FileProgress(Part, TotalParts)
             Loop
 
         End Using
@@ -897,6 +904,62 @@ Function GetCommitStatus(ByVal BatchID As String, ByRef NumRecsProc As String, B
 
     Return Status
 End Function
+
+''' <summary>
+''' Creates the import process for the file, with a column map of the caret-separated batch
+''' columns and collectionList, uploads the file and launches the import on XSvc. Returns the new
+''' import process ID, or String.Empty with res set on any failure.
+''' </summary>
+Public Function ImportFile(ByVal ImportName As String, ByVal BatchTemplateID As String, ByVal FileName As String, ByVal BatchColumns As String, ByRef res As String) As String
+    Try
+        res = String.Empty
+        Dim request As New DataFormSaveRequest
+        request.FormID = New Guid(ImportAddFormID)
+        request.ClientAppInfo = New ClientAppInfoHeader With {.ClientAppName = appName, .REDatabaseToUse = dbName}
+        request.FileUploadKey = Guid.NewGuid
+        request.DataFormItem = New DataForms.DataFormItem
+        request.DataFormItem.SetValue("NAME", ImportName)
+        request.DataFormItem.SetValue("BATCHTEMPLATEID", New Guid(BatchTemplateID))
+        request.DataFormItem.SetValue("FILENAME", Path.GetFileName(FileName))
+        request.DataFormItem.SetValue(BuildMapField().FieldID, MapFields(New List(Of String)(BatchColumns.Split("^"c))))
+
+        UploadFile(FileName, XSvc, request, "FILENAME")
+        Dim ImportID As String = XSvc.DataFormSave(request).ID
+        LaunchBusinessProcess(ImportBusinessProcID, ImportID)
+        Return ImportID
+    Catch ex As Exception
+        res = "ImportFile Error: " & ex.Message
+        Return String.Empty
+    End Try
+End Function
+
+''' <summary>
+''' Launches the commit of the batch on XSvc; GetCommitStatus reads how it went.
+''' </summary>
+Public Function CommitBatch(ByVal BatchID As String, ByRef res As String) As Boolean
+    Try
+        res = String.Empty
+        LaunchBusinessProcess(CommitBatchProcID, BatchID)
+        Return True
+    Catch ex As Exception
+        res = "CommitBatch Error: " & ex.Message
+        Return False
+    End Try
+End Function
+
+''' <summary>
+''' Starts the business process for the parameter set without waiting; BusinessProcessCallback
+''' completes it.
+''' </summary>
+Private Sub LaunchBusinessProcess(ByVal processID As String, ByVal parameterSetID As String)
+    Dim info As New BusinessProcessInfo
+    info.processID = processID
+    info.request = New BusinessProcessLaunchRequest
+    info.request.BusinessProcessID = New Guid(processID)
+    info.request.ParameterSetID = New Guid(parameterSetID)
+    info.request.ClientAppInfo = New ClientAppInfoHeader With {.ClientAppName = appName, .REDatabaseToUse = dbName}
+    XSvc.BeginBusinessProcessLaunch(info.request, AddressOf BusinessProcessCallback, info)
+End Sub
 #End Region
 
 #Region " Columns "

@@ -41,11 +41,15 @@ Namespace Blackbaud.AppFx.WebAPI
         End Function
 
         ''' <summary>
-        ''' Loads the form and builds T through its (reply, request) constructor.
+        ''' Loads the form and builds T through its (reply, request) constructor, or through its
+        ''' (reply) constructor where it has no such one, as view form data.
         ''' </summary>
         Public Shared Function GetFormData(Of T)(ByVal provider As AppFxWebServiceProvider, ByVal request As DataFormLoadRequest) As T
             Dim reply = provider.CreateWebService().DataFormLoad(request)
-            Return CType(Activator.CreateInstance(GetType(T), BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, New Object() {reply, request}, CultureInfo.InvariantCulture), T)
+            Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+            Dim args As Object() = {reply, request}
+            If GetType(T).GetConstructor(Flags, Nothing, {GetType(DataFormLoadReply), GetType(DataFormLoadRequest)}, Nothing) Is Nothing Then args = {reply}
+            Return CType(Activator.CreateInstance(GetType(T), Flags, Nothing, args, CultureInfo.InvariantCulture), T)
         End Function
 
         Public Shared Sub ValidateRecordId(ByVal recordId As String)

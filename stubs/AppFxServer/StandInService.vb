@@ -95,13 +95,11 @@ Public Class StandInService
                 Upload(context.Request)
                 Reply(response, 200, String.Empty)
             ElseIf path.EndsWith("/AppFxWebService.asmx", StringComparison.OrdinalIgnoreCase) Then
-                Dim answer As Object
-                SyncLock _lock
-                    answer = Dispatch(context.Request.Headers("SOAPAction"), context.Request.InputStream)
-                End SyncLock
-                response.ContentType = "text/xml; charset=utf-8"
                 Using buffer As New MemoryStream
-                    AppFxWebService.WriteMessage(buffer, answer)
+                    SyncLock _lock
+                        AppFxWebService.WriteMessage(buffer, Dispatch(context.Request.Headers("SOAPAction"), context.Request.InputStream))
+                    End SyncLock
+                    response.ContentType = "text/xml; charset=utf-8"
                     response.ContentLength64 = buffer.Length
                     buffer.WriteTo(response.OutputStream)
                 End Using

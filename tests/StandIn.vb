@@ -56,7 +56,7 @@ Public NotInheritable Class StandIn
     ''' </summary>
     Public Sub WaitForLaunch(ByVal parameterSetId As String)
         For attempt = 1 To 100
-            If Logged("BusinessProcessLaunch").Any(Function(l) l.Contains(parameterSetId)) Then Return
+            If Logged("parameter set " & parameterSetId).Any() Then Return
             Threading.Thread.Sleep(50)
         Next
         Throw New TimeoutException("No launch for " & parameterSetId)

@@ -109,7 +109,11 @@ Public Class StandInService
             End If
         Catch ex As Exception
             Write("fault: " & ex.Message)
-            Reply(response, 500, ex.Message)
+            Try
+                Reply(response, 500, ex.Message)
+            Catch gone As Exception When TypeOf gone Is ObjectDisposedException OrElse TypeOf gone Is HttpListenerException OrElse TypeOf gone Is InvalidOperationException
+                ' The service was stopped or the caller went away; there is no one left to answer.
+            End Try
         End Try
     End Sub
 

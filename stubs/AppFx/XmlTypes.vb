@@ -10,9 +10,6 @@ Namespace Blackbaud.AppFx.XmlTypes
     Public Enum FormFieldDataType
         [String]
         [Integer]
-        [Decimal]
-        [Boolean]
-        Guid
         XML
     End Enum
 
@@ -79,39 +76,30 @@ Namespace Blackbaud.AppFx.XmlTypes.DataForms
             Return value IsNot Nothing
         End Function
 
-        Private Function TryGetRaw(ByVal id As String, ByRef raw As Object) As Boolean
+        ''' <summary>
+        ''' Converts the field's value for the caller; an absent or null field gives False.
+        ''' </summary>
+        Private Function TryConvert(Of T)(ByVal id As String, ByRef value As T, ByVal convert As Func(Of Object, T)) As Boolean
             Dim field As DataFormFieldValue = Nothing
             If Not TryGetValue(id, field) OrElse field.Value Is Nothing Then Return False
-            raw = field.Value
+            value = convert(field.Value)
             Return True
         End Function
 
         Public Function TryGetValueForPropertyAssignment(ByVal id As String, ByRef value As String) As Boolean
-            Dim raw As Object = Nothing
-            If Not TryGetRaw(id, raw) Then Return False
-            value = Convert.ToString(raw, CultureInfo.InvariantCulture)
-            Return True
+            Return TryConvert(id, value, Function(raw) System.Convert.ToString(raw, CultureInfo.InvariantCulture))
         End Function
 
         Public Function TryGetValueForPropertyAssignment(ByVal id As String, ByRef value As Guid) As Boolean
-            Dim raw As Object = Nothing
-            If Not TryGetRaw(id, raw) Then Return False
-            value = If(TypeOf raw Is Guid, CType(raw, Guid), New Guid(raw.ToString()))
-            Return True
+            Return TryConvert(id, value, Function(raw) If(TypeOf raw Is Guid, CType(raw, Guid), New Guid(raw.ToString())))
         End Function
 
         Public Function TryGetValueForPropertyAssignment(ByVal id As String, ByRef value As Boolean) As Boolean
-            Dim raw As Object = Nothing
-            If Not TryGetRaw(id, raw) Then Return False
-            value = Convert.ToBoolean(raw, CultureInfo.InvariantCulture)
-            Return True
+            Return TryConvert(id, value, Function(raw) System.Convert.ToBoolean(raw, CultureInfo.InvariantCulture))
         End Function
 
         Public Function TryGetValueForPropertyAssignment(ByVal id As String, ByRef value As Byte) As Boolean
-            Dim raw As Object = Nothing
-            If Not TryGetRaw(id, raw) Then Return False
-            value = Convert.ToByte(raw, CultureInfo.InvariantCulture)
-            Return True
+            Return TryConvert(id, value, Function(raw) System.Convert.ToByte(raw, CultureInfo.InvariantCulture))
         End Function
 
         Public Function ToXml() As String

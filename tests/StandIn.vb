@@ -4,7 +4,7 @@ Imports AppFxServer
 Imports Blackbaud.AppFx.WebAPI
 
 ''' <summary>
-''' Starts the stand-in service in-process on a free loopback port with the tests' seed, and
+''' Starts the stand-in service in-process on a free loopback port with the shipped seed, and
 ''' connects RPIClass and a provider to it the way the program does.
 ''' </summary>
 Public NotInheritable Class StandIn

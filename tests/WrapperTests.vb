@@ -100,9 +100,27 @@ Public Class WrapperTests
         import.BATCHTEMPLATEID = New Guid(TemplateId)
         Dim importId = import.Save(provider)
         Assert.NotEqual(batchId, importId)
-        Assert.True(_standIn.Service.GetRecord(importId).TryGetValue("BATCHTEMPLATEID", field))
-        Assert.Equal(New Guid(TemplateId), field.Value)
+        Dim importTemplate As Guid
+        Assert.True(_standIn.Service.GetRecord(importId).TryGetValueForPropertyAssignment("BATCHTEMPLATEID", importTemplate))
+        Assert.Equal(New Guid(TemplateId), importTemplate)
         Assert.Single(_standIn.Logged("DataFormSave form " & AddForms.ImportProcess.ImportProcessAddForm.SpecId.ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub ImportSavedByTheAddFormOpensInTheEditFormThatHoldsItsOwnerAsText()
+        Dim provider = _standIn.Provider()
+        Dim owner = Guid.NewGuid()
+        Dim added = AddForms.ImportProcess.ImportProcessAddForm.LoadData(provider)
+        added.NAME = "Owned import"
+        added.BATCHOWNERID = owner
+        Dim importId = added.Save(provider)
+        Dim import = ImportProcessEditForm.LoadData(provider, importId)
+        Assert.Equal(owner.ToString(), import.BATCHOWNERID)
+        import.NAME = "Owned import, renamed"
+        Assert.Equal(importId, import.Save(provider))
+        import = ImportProcessEditForm.LoadData(provider, importId)
+        Assert.Equal("Owned import, renamed", import.NAME)
+        Assert.Equal(owner.ToString(), import.BATCHOWNERID)
     End Sub
 
     <Fact>

@@ -213,7 +213,7 @@ Public Class StandInService
         Dim record = _records(id)
         If request.DataFormItem IsNot Nothing Then
             For Each value In request.DataFormItem.Values
-                record.Item.SetValue(value.ID, value.Value)
+                record.Item.SetValue(value.ID, If(TypeOf value.Value Is Guid, value.Value.ToString(), value.Value))
             Next
         End If
         Dim key = request.FileUploadKey.ToString()

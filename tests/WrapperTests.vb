@@ -16,6 +16,7 @@ Public Class WrapperTests
     Implements IDisposable
 
     Private Const TemplateId As String = "c0e7d9a4-1b2f-4a6e-8d3c-5f9e0a7b0001"
+    Private Const OtherTemplateId As String = "c0e7d9a4-1b2f-4a6e-8d3c-5f9e0a7b0003"
     Private Const BatchRecord As String = "e4b0c1d2-7a8f-4b3e-9c6d-1a2b3c4d0100"
     Private Const ImportRecord As String = "a1b2c3d4-e5f6-4a7b-8c9d-0e1f2a3b0200"
     Private ReadOnly _standIn As New StandIn
@@ -74,6 +75,20 @@ Public Class WrapperTests
         import = ImportProcessEditForm.LoadData(provider, ImportRecord)
         Assert.Equal("Renamed import", import.NAME)
         Assert.Equal({"LOOKUP_ID", "KEYNAME"}, import.COLUMNMAP.Select(Function(c) c.BATCHTEMPLATECOLUMN))
+
+        Dim modeling = ModelingAndPropensityImportProcessEditForm.LoadData(provider, ImportRecord)
+        modeling.BATCHTEMPLATEID = New Guid(OtherTemplateId)
+        modeling.Save(provider)
+        Assert.Equal(New Guid(OtherTemplateId), ModelingAndPropensityImportProcessEditForm.LoadData(provider, ImportRecord).BATCHTEMPLATEID)
+        Dim giving = RE7IntegrationGivingSummaryImportProcessEditForm.LoadData(provider, ImportRecord)
+        giving.BATCHTEMPLATEID = New Guid(TemplateId)
+        giving.Save(provider)
+        Assert.Equal(New Guid(TemplateId), RE7IntegrationGivingSummaryImportProcessEditForm.LoadData(provider, ImportRecord).BATCHTEMPLATEID)
+
+        Dim batch = EditForms.Batch.Batch.LoadData(provider, BatchRecord)
+        batch.ERRORFILTER = "2"
+        batch.Save(provider)
+        Assert.Equal("2", EditForms.Batch.Batch.LoadData(provider, BatchRecord).ERRORFILTER)
     End Sub
 
     <Fact>
@@ -104,6 +119,15 @@ Public Class WrapperTests
         Assert.True(_standIn.Service.GetRecord(importId).TryGetValueForPropertyAssignment("BATCHTEMPLATEID", importTemplate))
         Assert.Equal(New Guid(TemplateId), importTemplate)
         Assert.Single(_standIn.Logged("DataFormSave form " & AddForms.ImportProcess.ImportProcessAddForm.SpecId.ToString()))
+
+        Dim modeling = AddForms.ImportProcess.ModelingAndPropensityImportProcessAddForm.LoadData(provider)
+        modeling.BATCHTEMPLATEID = New Guid(TemplateId)
+        Dim giving = AddForms.ImportProcess.RE7IntegrationGivingSummaryImportProcessAddForm.LoadData(provider)
+        giving.BATCHTEMPLATEID = New Guid(TemplateId)
+        For Each saved In {modeling.Save(provider), giving.Save(provider)}
+            Assert.True(_standIn.Service.GetRecord(saved).TryGetValueForPropertyAssignment("BATCHTEMPLATEID", importTemplate))
+            Assert.Equal(New Guid(TemplateId), importTemplate)
+        Next
     End Sub
 
     <Fact>

@@ -245,6 +245,9 @@ Namespace AddForms.ImportProcess
             value = Me.ORIGINALFILENAME
             dfi.SetValueIfNotNull("ORIGINALFILENAME", value)
 
+            value = Me.BATCHTEMPLATEID
+            dfi.SetValueIfNotNull("BATCHTEMPLATEID", value)
+
             ' Each element is converted to its own DataFormItem, so nested
             ' COLLECTIONFIELDCOLUMNMAP entries are saved too. A Nothing array stays Nothing and is
             ' left out, and an empty array saves as an empty list.

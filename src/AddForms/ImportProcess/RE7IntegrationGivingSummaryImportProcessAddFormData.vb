@@ -354,6 +354,8 @@ Public NotInheritable Class RE7IntegrationGivingSummaryImportProcessAddFormData
 			dfi.SetValueIfNotNull("IMPORTFILESERVER", oValue)
 			oValue = Me.ORIGINALFILENAME
 			dfi.SetValueIfNotNull("ORIGINALFILENAME", oValue)
+			oValue = Me.BATCHTEMPLATEID
+			dfi.SetValueIfNotNull("BATCHTEMPLATEID", oValue)
 			oValue = Me.COLUMNMAP
 			''' <summary>
 			'''Serialize a TypedValue field

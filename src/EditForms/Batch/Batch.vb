@@ -190,6 +190,8 @@ Public NotInheritable Class BatchData
         dfi.SetValueIfNotNull("CONTEXTID", vNull)
         vNull = Me.USEPAGING ' Get the Nullabe value as an Object.
         dfi.SetValueIfNotNull("USEPAGING", vNull)
+        vNull = Me.ERRORFILTER
+        dfi.SetValueIfNotNull("ERRORFILTER", vNull)
 
         Return dfi
 	End Function

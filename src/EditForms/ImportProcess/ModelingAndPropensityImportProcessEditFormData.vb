@@ -245,6 +245,9 @@ Namespace EditForms.ImportProcess
             value = ORIGINALFILENAME
             dfi.SetValueIfNotNull("ORIGINALFILENAME", (value))
 
+            value = BATCHTEMPLATEID
+            dfi.SetValueIfNotNull("BATCHTEMPLATEID", (value))
+
             ' A Nothing COLUMNMAP is passed on as Nothing, while an empty array becomes an empty
             ' collection. The two are sent differently.
             value = COLUMNMAP

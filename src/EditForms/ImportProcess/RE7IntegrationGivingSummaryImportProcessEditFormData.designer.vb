@@ -220,6 +220,9 @@ Namespace EditForms.ImportProcess
             fieldValue = Me.ORIGINALFILENAME
             dfi.SetValueIfNotNull("ORIGINALFILENAME", fieldValue)
             
+            fieldValue = Me.BATCHTEMPLATEID
+            dfi.SetValueIfNotNull("BATCHTEMPLATEID", fieldValue)
+            
             fieldValue = Me.COLUMNMAP
             If ((Not (fieldValue) Is Nothing) AndAlso (Not (fieldValue) Is DBNull.Value)) Then
                 Dim items As System.Collections.Generic.List(Of Blackbaud.AppFx.XmlTypes.DataForms.DataFormItem) = New System.Collections.Generic.List(Of Blackbaud.AppFx.XmlTypes.DataForms.DataFormItem)

@@ -224,7 +224,7 @@ Public Function AddBatchTemplate(ByVal BatchTemplateName As String, ByVal Templa
         Next
 
         Dim fields As String = String.Empty
-        Dim mbrMaps As String = AddFieldsToBatch(ConstituentUpdateBatchGuid, cleanFieldList, fields)
+        Dim mbrMaps As String = AddFieldsToBatch(BaseTypeGuid, cleanFieldList, fields)
         batchAdd.BATCHFIELDS = mbrMaps
         batchAdd.DESCRIPTION = TemplateDesc
 
@@ -515,6 +515,7 @@ Public Function GetEndPointURI(ByVal siteID As String, ByVal instanceType As Ins
     LoginRequest.AllowAutoRedirect = True
     Dim LoginResponse As HttpWebResponse = LoginRequest.GetResponse()
     Dim EndPointUrl As String = LoginResponse.ResponseUri.AbsoluteUri
+    LoginResponse.Close()
 
     Return EndPointUrl
 

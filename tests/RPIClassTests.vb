@@ -13,6 +13,7 @@ Public Class RPIClassTests
     Private Const RevenueWorkflow As String = "2f0c5c2e-0d7b-4c55-a5a3-4e7a1b8d0002"
     Private Const RevenueScheme As String = "8a41d2b6-3f7e-4e0c-9b57-61d0c4e90002"
     Private Const SeededTemplate As String = "c0e7d9a4-1b2f-4a6e-8d3c-5f9e0a7b0001"
+    Private Const RevenueBatch As String = "5a9d3e7b-2c4f-4b8a-9d1e-6f0a2b3c4d01"
 
     Private ReadOnly _standIn As New StandIn
 
@@ -101,6 +102,9 @@ Public Class RPIClassTests
         Assert.Equal("Gift entry", description)
         Assert.Equal(RevenueWorkflow, GuidOf(saved, "BATCHWORKFLOWID"))
         Assert.Equal(RevenueScheme, GuidOf(saved, "NUMBERINGSCHEMEID"))
+
+        id = rpi.AddBatchTemplate("Gifts", "Gift entry", RevenueBatch, "Revenue Batch", "LOOKUP_ID^AMOUNT^PHONES", res)
+        Assert.Equal({"LOOKUP_ID", "AMOUNT"}, LayoutIds(_standIn.Service.GetRecord(id)))
 
         Assert.Equal("", rpi.AddBatchTemplate("Gifts", "Gift entry", ConstituentUpdateBatch, "Revenue Batch", Nothing, res))
         Assert.StartsWith("Add BatchTemplate Error: ", res)

@@ -10,6 +10,60 @@ Imports Blackbaud.AppFx.XmlTypes.DataForms
 
 Namespace EditForms.Batch
 
+<Global.System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> Partial Public NotInheritable Class BatchPropertiesEditDataForm
+
+    ''' <summary>
+    ''' Used by the shared load helpers below to choose which form the service loads.
+    ''' </summary>
+    Private Shared ReadOnly _specId As System.Guid = New System.Guid("1e4a21e2-2a29-44ab-8f65-83f3037c98f8")
+
+    ''' <summary>
+    ''' Private so only the shared members are usable.
+    ''' </summary>
+    Private Sub New()
+    End Sub
+
+    Public Shared ReadOnly Property SpecId As System.Guid
+      Get
+        Return _specId
+      End Get
+    End Property
+
+    Public Shared Function CreateLoadRequest(
+        ByVal provider As Blackbaud.AppFx.WebAPI.AppFxWebServiceProvider) _
+        As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest
+
+      Return Blackbaud.AppFx.WebAPI.DataFormServices.CreateDataFormLoadRequest(provider, BatchPropertiesEditDataForm.SpecId)
+    End Function
+
+    ''' <summary>
+    ''' Builds a request for this form's spec and sets the record ID before loading.
+    ''' </summary>
+    Public Shared Function LoadData(
+        ByVal provider As Blackbaud.AppFx.WebAPI.AppFxWebServiceProvider, _
+        ByVal recordID As String) _
+        As BatchPropertiesEditDataFormData
+
+      Dim req As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest
+
+      req = BatchPropertiesEditDataForm.CreateLoadRequest(provider)
+      req.RecordID = recordID
+
+      Return BatchPropertiesEditDataForm.LoadData(provider, req)
+    End Function
+
+    ''' <summary>
+    ''' Use this overload when the request needs more settings than the record ID.
+    ''' </summary>
+    Public Shared Function LoadData(
+        ByVal provider As Blackbaud.AppFx.WebAPI.AppFxWebServiceProvider, _
+        ByVal request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest) _
+        As BatchPropertiesEditDataFormData
+
+      Return Blackbaud.AppFx.WebAPI.DataFormServices.GetFormData(Of BatchPropertiesEditDataFormData)(provider, request)
+    End Function
+  End Class
+  
   
   <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
   Public NotInheritable Class BatchPropertiesEditDataFormData
@@ -241,396 +295,6 @@ Namespace EditForms.Batch
       dfi.SetValueIfNotNull("AUTOSAVEONROWCHANGE", ValueForSave)
       ValueForSave = Me.DISABLEADDNEWROW
       dfi.SetValueIfNotNull("DISABLEADDNEWROW", ValueForSave)
-      Return dfi
-    End Function
-
-    Public Overrides Sub SetValuesFromDataFormItem(ByVal dataFormItem As DataFormItem)
-      Me.SetValues(dataFormItem)
-    End Sub
-
-  End Class
-
-  <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
-  Public NotInheritable Class BatchStatusEditForm
-  
-    Private Shared ReadOnly _specId As Guid = New Guid("75708380-c4c5-4b20-9ed5-53dcdc24b850")
-
-    Private Sub New()
-    End Sub
-
-    Public Shared ReadOnly Property SpecId() As Guid
-      Get
-        Return _specId
-      End Get
-    End Property
-
-    Public Shared Function CreateLoadRequest(ByVal provider As AppFxWebServiceProvider) As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest
-      Return DataFormServices.CreateDataFormLoadRequest(provider, _specId)
-    End Function
-
-    Public Shared Function LoadData(ByVal provider As AppFxWebServiceProvider, ByVal recordID As String) As BatchStatusEditFormData
-      Dim request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest = CreateLoadRequest(provider)
-      request.RecordID = recordID
-      Return LoadData(provider, request)
-    End Function
-
-    Public Shared Function LoadData(ByVal provider As AppFxWebServiceProvider, ByVal request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest) As BatchStatusEditFormData
-      Return DataFormServices.GetFormData(Of BatchStatusEditFormData)(provider, request)
-    End Function
-
-  End Class
-
-  <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
-  Public NotInheritable Class BatchStatusEditFormData
-    Inherits Blackbaud.AppFx.WebAPI.EditFormData
-  
-    Private _OWNERID As System.Nullable(Of System.Guid)
-    Private _BATCHWORKFLOWSTATENAME As System.String
-    Private _BATCHWORKFLOWSTATEID As System.Nullable(Of System.Guid)
-    Private _PREVIOUSOWNER As System.String
-    Private _NEXTBATCHWORKFLOWTASKID As System.Nullable(Of System.Guid)
-    Private _COMMENTS As System.String
-    Private _CURRENTBATCHID As System.Nullable(Of System.Guid)
-    
-    Public Sub New()
-      MyBase.New(Nothing)
-    End Sub
-
-    Friend Sub New(ByVal reply As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadReply, ByVal request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest)
-      MyBase.New(request.RecordID)
-      If Not reply Is Nothing AndAlso Not reply.DataFormItem Is Nothing Then
-        SetValues(reply.DataFormItem)
-      End If
-    End Sub
-
-    Public Sub New(ByVal dfi As DataFormItem)
-      If dfi Is Nothing = False Then Me.SetValues(dfi)
-    End Sub
-
-    Public Sub New(ByVal dataFormItemXml As String)
-      MyBase.SetValuesFromDataFormItem(dataFormItemXml)
-    End Sub
-
-    
-    Public Property OWNERID() As System.Nullable(Of System.Guid)
-      Get
-        Return _OWNERID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._OWNERID = Value
-      End Set
-    End Property
-
-    
-    Public Property BATCHWORKFLOWSTATENAME() As System.String
-      Get
-        Return _BATCHWORKFLOWSTATENAME
-      End Get
-      Set(ByVal Value As System.String)
-        Me._BATCHWORKFLOWSTATENAME = Value
-      End Set
-    End Property
-
-    
-    Public Property BATCHWORKFLOWSTATEID() As System.Nullable(Of System.Guid)
-      Get
-        Return _BATCHWORKFLOWSTATEID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._BATCHWORKFLOWSTATEID = Value
-      End Set
-    End Property
-
-    
-    Public Property PREVIOUSOWNER() As System.String
-      Get
-        Return _PREVIOUSOWNER
-      End Get
-      Set(ByVal Value As System.String)
-        Me._PREVIOUSOWNER = Value
-      End Set
-    End Property
-
-    
-    Public Property NEXTBATCHWORKFLOWTASKID() As System.Nullable(Of System.Guid)
-      Get
-        Return _NEXTBATCHWORKFLOWTASKID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._NEXTBATCHWORKFLOWTASKID = Value
-      End Set
-    End Property
-
-    
-    Public Property COMMENTS() As System.String
-      Get
-        Return _COMMENTS
-      End Get
-      Set(ByVal Value As System.String)
-        Me._COMMENTS = Value
-      End Set
-    End Property
-
-    
-    Public Property CURRENTBATCHID() As System.Nullable(Of System.Guid)
-      Get
-        Return _CURRENTBATCHID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._CURRENTBATCHID = Value
-      End Set
-    End Property
-
-    Public Overrides ReadOnly Property DataFormInstanceID() As System.Guid
-      Get
-        Return BatchStatusEditForm.SpecId
-      End Get
-    End Property
-
-    Public Overrides Function ToDataFormItem() As DataFormItem
-      Return Me.BuildDataFormItemForSave
-    End Function
-
-    Friend Sub SetValues(ByVal dfi As DataFormItem)
-      Dim rawValue As Object = Nothing
-      Dim dfv As DataFormFieldValue = Nothing
-      Dim tmpGuid As Guid = Nothing
-      Dim tmpDateTime As DateTime = Nothing
-      Dim tmpString As String = Nothing
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("OWNERID", tmpGuid) Then
-        OWNERID = tmpGuid
-      End If
-      tmpString = Nothing
-      If dfi.TryGetValueForPropertyAssignment("BATCHWORKFLOWSTATENAME", tmpString) Then
-        BATCHWORKFLOWSTATENAME = tmpString
-      End If
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("BATCHWORKFLOWSTATEID", tmpGuid) Then
-        BATCHWORKFLOWSTATEID = tmpGuid
-      End If
-      tmpString = Nothing
-      If dfi.TryGetValueForPropertyAssignment("PREVIOUSOWNER", tmpString) Then
-        PREVIOUSOWNER = tmpString
-      End If
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("NEXTBATCHWORKFLOWTASKID", tmpGuid) Then
-        NEXTBATCHWORKFLOWTASKID = tmpGuid
-      End If
-      tmpString = Nothing
-      If dfi.TryGetValueForPropertyAssignment("COMMENTS", tmpString) Then
-        COMMENTS = tmpString
-      End If
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("CURRENTBATCHID", tmpGuid) Then
-        CURRENTBATCHID = tmpGuid
-      End If
-    End Sub
-
-    Private Function BuildDataFormItemForSave() As DataFormItem
-      Dim dfi As New DataFormItem()
-      Dim ValueForSave As Object = Nothing
-      ValueForSave = Me.OWNERID
-      dfi.SetValueIfNotNull("OWNERID", ValueForSave)
-      ValueForSave = Me.NEXTBATCHWORKFLOWTASKID
-      dfi.SetValueIfNotNull("NEXTBATCHWORKFLOWTASKID", ValueForSave)
-      ValueForSave = Me.COMMENTS
-      dfi.SetValueIfNotNull("COMMENTS", ValueForSave)
-      Return dfi
-    End Function
-
-    Public Overrides Sub SetValuesFromDataFormItem(ByVal dataFormItem As DataFormItem)
-      Me.SetValues(dataFormItem)
-    End Sub
-
-  End Class
-
-  <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
-  Public NotInheritable Class BatchStatusEditForm2
-  
-    Private Shared ReadOnly _specId As Guid = New Guid("2b7302fa-6496-4f5c-a4dd-c4519f805c85")
-
-    Private Sub New()
-    End Sub
-
-    Public Shared ReadOnly Property SpecId() As Guid
-      Get
-        Return _specId
-      End Get
-    End Property
-
-    Public Shared Function CreateLoadRequest(ByVal provider As AppFxWebServiceProvider) As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest
-      Return DataFormServices.CreateDataFormLoadRequest(provider, _specId)
-    End Function
-
-    Public Shared Function LoadData(ByVal provider As AppFxWebServiceProvider, ByVal recordID As String) As BatchStatusEditForm2Data
-      Dim request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest = CreateLoadRequest(provider)
-      request.RecordID = recordID
-      Return LoadData(provider, request)
-    End Function
-
-    Public Shared Function LoadData(ByVal provider As AppFxWebServiceProvider, ByVal request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest) As BatchStatusEditForm2Data
-      Return DataFormServices.GetFormData(Of BatchStatusEditForm2Data)(provider, request)
-    End Function
-
-  End Class
-
-  <System.CodeDom.Compiler.GeneratedCodeAttribute("BBMetalWeb", "2011.8.2.0")> _
-  Public NotInheritable Class BatchStatusEditForm2Data
-    Inherits Blackbaud.AppFx.WebAPI.EditFormData
-  
-    Private _OWNERID As System.Nullable(Of System.Guid)
-    Private _BATCHWORKFLOWSTATENAME As System.String
-    Private _BATCHWORKFLOWSTATEID As System.Nullable(Of System.Guid)
-    Private _PREVIOUSOWNER As System.String
-    Private _NEXTBATCHWORKFLOWTASKID As System.Nullable(Of System.Guid)
-    Private _COMMENTS As System.String
-    Private _CURRENTBATCHID As System.Nullable(Of System.Guid)
-    
-    Public Sub New()
-      MyBase.New(Nothing)
-    End Sub
-
-    Friend Sub New(ByVal reply As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadReply, ByVal request As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRequest)
-      MyBase.New(request.RecordID)
-      If Not reply Is Nothing AndAlso Not reply.DataFormItem Is Nothing Then
-        SetValues(reply.DataFormItem)
-      End If
-    End Sub
-
-    Public Sub New(ByVal dfi As DataFormItem)
-      If dfi Is Nothing = False Then Me.SetValues(dfi)
-    End Sub
-
-    Public Sub New(ByVal dataFormItemXml As String)
-      MyBase.SetValuesFromDataFormItem(dataFormItemXml)
-    End Sub
-
-    
-    Public Property OWNERID() As System.Nullable(Of System.Guid)
-      Get
-        Return _OWNERID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._OWNERID = Value
-      End Set
-    End Property
-
-    
-    Public Property BATCHWORKFLOWSTATENAME() As System.String
-      Get
-        Return _BATCHWORKFLOWSTATENAME
-      End Get
-      Set(ByVal Value As System.String)
-        Me._BATCHWORKFLOWSTATENAME = Value
-      End Set
-    End Property
-
-    
-    Public Property BATCHWORKFLOWSTATEID() As System.Nullable(Of System.Guid)
-      Get
-        Return _BATCHWORKFLOWSTATEID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._BATCHWORKFLOWSTATEID = Value
-      End Set
-    End Property
-
-    
-    Public Property PREVIOUSOWNER() As System.String
-      Get
-        Return _PREVIOUSOWNER
-      End Get
-      Set(ByVal Value As System.String)
-        Me._PREVIOUSOWNER = Value
-      End Set
-    End Property
-
-    
-    Public Property NEXTBATCHWORKFLOWTASKID() As System.Nullable(Of System.Guid)
-      Get
-        Return _NEXTBATCHWORKFLOWTASKID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._NEXTBATCHWORKFLOWTASKID = Value
-      End Set
-    End Property
-
-    
-    Public Property COMMENTS() As System.String
-      Get
-        Return _COMMENTS
-      End Get
-      Set(ByVal Value As System.String)
-        Me._COMMENTS = Value
-      End Set
-    End Property
-
-    
-    Public Property CURRENTBATCHID() As System.Nullable(Of System.Guid)
-      Get
-        Return _CURRENTBATCHID
-      End Get
-      Set(ByVal Value As System.Nullable(Of System.Guid))
-        Me._CURRENTBATCHID = Value
-      End Set
-    End Property
-
-    Public Overrides ReadOnly Property DataFormInstanceID() As System.Guid
-      Get
-        Return BatchStatusEditForm2.SpecId
-      End Get
-    End Property
-
-    Public Overrides Function ToDataFormItem() As DataFormItem
-      Return Me.BuildDataFormItemForSave
-    End Function
-
-    Friend Sub SetValues(ByVal dfi As DataFormItem)
-      Dim rawValue As Object = Nothing
-      Dim dfv As DataFormFieldValue = Nothing
-      Dim tmpGuid As Guid = Nothing
-      Dim tmpDateTime As DateTime = Nothing
-      Dim tmpString As String = Nothing
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("OWNERID", tmpGuid) Then
-        OWNERID = tmpGuid
-      End If
-      tmpString = Nothing
-      If dfi.TryGetValueForPropertyAssignment("BATCHWORKFLOWSTATENAME", tmpString) Then
-        BATCHWORKFLOWSTATENAME = tmpString
-      End If
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("BATCHWORKFLOWSTATEID", tmpGuid) Then
-        BATCHWORKFLOWSTATEID = tmpGuid
-      End If
-      tmpString = Nothing
-      If dfi.TryGetValueForPropertyAssignment("PREVIOUSOWNER", tmpString) Then
-        PREVIOUSOWNER = tmpString
-      End If
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("NEXTBATCHWORKFLOWTASKID", tmpGuid) Then
-        NEXTBATCHWORKFLOWTASKID = tmpGuid
-      End If
-      tmpString = Nothing
-      If dfi.TryGetValueForPropertyAssignment("COMMENTS", tmpString) Then
-        COMMENTS = tmpString
-      End If
-      tmpGuid = Nothing
-      If dfi.TryGetValueForPropertyAssignment("CURRENTBATCHID", tmpGuid) Then
-        CURRENTBATCHID = tmpGuid
-      End If
-    End Sub
-
-    Private Function BuildDataFormItemForSave() As DataFormItem
-      Dim dfi As New DataFormItem()
-      Dim ValueForSave As Object = Nothing
-      ValueForSave = Me.OWNERID
-      dfi.SetValueIfNotNull("OWNERID", ValueForSave)
-      ValueForSave = Me.NEXTBATCHWORKFLOWTASKID
-      dfi.SetValueIfNotNull("NEXTBATCHWORKFLOWTASKID", ValueForSave)
-      ValueForSave = Me.COMMENTS
-      dfi.SetValueIfNotNull("COMMENTS", ValueForSave)
       Return dfi
     End Function
 

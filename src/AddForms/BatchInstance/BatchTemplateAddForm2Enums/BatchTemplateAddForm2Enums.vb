@@ -18,4 +18,19 @@ Public Enum TEMPLATEUSECODE
 	[SystemDefined]
 End Enum
 
+''' <summary>
+''' Same names as in BatchDesignAddFormEnums but a distinct type, so moving between them needs a
+''' cast.
+''' </summary>
+Public Enum TEMPLATEPERMISSIONS_GRANTORDENY As Integer
+	[Value2] = 2
+	[Granted] = 1
+	[Denied] = 0
+End Enum
+Public Enum CUSTOMIZEPERMISSIONS_GRANTORDENY As Integer
+	[Value2] = 2
+	[Granted] = 1
+	[Denied] = 0
+End Enum
+
 End Namespace

@@ -14,18 +14,3 @@ Namespace AddForms.BatchInstance.BatchDesignAddFormEnums
 		[Denied] = 0
 	End Enum
 End Namespace
-Namespace AddForms.BatchInstance.BatchTemplateAddForm2Enums
-	''' <summary>
-	''' Same names as above but a distinct type, so moving between them needs a cast.
-	''' </summary>
-	Public Enum TEMPLATEPERMISSIONS_GRANTORDENY As Integer
-		[Value2] = 2
-		[Granted] = 1
-		[Denied] = 0
-	End Enum
-	Public Enum CUSTOMIZEPERMISSIONS_GRANTORDENY As Integer
-		[Value2] = 2
-		[Granted] = 1
-		[Denied] = 0
-	End Enum
-End Namespace

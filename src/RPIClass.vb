@@ -79,8 +79,7 @@ Public Class collectionField
 
     Public Sub New(ByVal sCollectionName As String, ByVal sCollectionFields As String)
         CollectionName = sCollectionName
-        clFields.Clear()
-        Me.clFields = New List(Of String)(sCollectionFields.Split(CChar("^")))
+        Me.clFields = New List(Of String)(sCollectionFields.Split("^"c))
     End Sub
 End Class
 
@@ -176,8 +175,7 @@ End Function
 Public Function AddConstituentBatchTemplate(ByRef res As String) As String
     Try
         res = String.Empty
-        ' This literal equals ConstituentUpdateBatchGuid, so the two must be changed together.
-        Dim batchAdd As AddForms.BatchInstance.BatchTemplateAddForm2Data = AddForms.BatchInstance.BatchTemplateAddForm2.LoadData(XService, "877DBC83-98F9-4008-98A0-902FDB35E819")
+        Dim batchAdd As AddForms.BatchInstance.BatchTemplateAddForm2Data = AddForms.BatchInstance.BatchTemplateAddForm2.LoadData(XService, ConstituentUpdateBatchGuid)
 
         batchAdd.NAME = "TA_CUB"
         Dim Merges As String = String.Empty
@@ -426,8 +424,7 @@ Function testLogin2358() As Boolean
     Dim resp = svc.GetAvailableREDatabases(r)
     Dim sResults As String = String.Empty
     For Each Db As String In resp.Databases
-        Dim dbParts As String() = Db.Split(";"c)
-        sResults = String.Concat(sResults, "^", Db.ToString())
+        sResults = String.Concat(sResults, "^", Db)
     Next
 
 
@@ -507,8 +504,8 @@ Public Function GetEndPointURI(ByVal siteID As String, ByVal instanceType As Ins
 
     Dim LoginUrl As String = String.Empty
 
-    If instanceType = instanceType.production Then LoginUrl = "https://login.blackbaudondemand.com/?SiteID={0}"
-    If instanceType = instanceType.staging Then LoginUrl = "https://stagelogin.blackbaudondemand.com/?SiteID={0}"
+    If instanceType = InstanceTypes.production Then LoginUrl = "https://login.blackbaudondemand.com/?SiteID={0}"
+    If instanceType = InstanceTypes.staging Then LoginUrl = "https://stagelogin.blackbaudondemand.com/?SiteID={0}"
 
     Dim LoginRequest As HttpWebRequest = HttpWebRequest.Create(String.Format(LoginUrl, siteID))
 
@@ -526,9 +523,9 @@ End Function
 ''' becomes ...?DBName=X&amp;InitialRequest=True.
 ''' </summary>
 Private Function GetUriWithValueAppended(ByVal existingUri As Uri, ByVal parameterName As String, ByVal parameterValue As String) As Uri
-    Dim Seperator As String = "?"
-    If existingUri.OriginalString.Contains("?") = True Then Seperator = "&"
-    Return New Uri(String.Format("{0}{1}{2}={3}", existingUri, Seperator, parameterName, parameterValue))
+    Dim Separator As String = "?"
+    If existingUri.OriginalString.Contains("?") = True Then Separator = "&"
+    Return New Uri(String.Format("{0}{1}{2}={3}", existingUri, Separator, parameterName, parameterValue))
 End Function
 
 Private Function GetServiceURLBasePath(ByVal serviceURL As String) As String
@@ -736,8 +733,6 @@ End Function
 ''' ("PHONES", "NUMBER") gives NUMBER. A null collectionName throws.
 ''' </summary>
 Function GetLayoutName(ByVal collectionName As String, ByVal fieldName As String) As String
-    GetLayoutName = Nothing
-
     GetLayoutName = fieldName
 
     'fields with layout id = CollectionName + "_" + FieldName
@@ -759,7 +754,6 @@ End Function
 Private Function MapFields(ByVal BatchList As List(Of String)) As DataForms.DataFormItem()
 
     Dim Mapped As New List(Of DataForms.DataFormItem)
-    Dim tmpList As String = String.Empty
     Dim colDic As Dictionary(Of String, Integer)
 
     colDic = New Dictionary(Of String, Integer)
@@ -767,15 +761,11 @@ Private Function MapFields(ByVal BatchList As List(Of String)) As DataForms.Data
     For f = 0 To BatchList.Count - 1
 
         Dim NewMap As New DataForms.DataFormItem
-        NewMap.SetValue("IMPORTFILECOLUMN", CType(BatchList(f), String))
-        NewMap.SetValue("BATCHTEMPLATECOLUMN", CType(BatchList(f), String))
-        tmpList = tmpList & vbCr & BatchList(f)
+        NewMap.SetValue("IMPORTFILECOLUMN", BatchList(f))
+        NewMap.SetValue("BATCHTEMPLATECOLUMN", BatchList(f))
         Mapped.Add(NewMap)
 
     Next
-
-    tmpList = String.Empty
-
 
     If collectionList.Count > 0 Then
 
@@ -785,7 +775,6 @@ Private Function MapFields(ByVal BatchList As List(Of String)) As DataForms.Data
             NewMap.SetValue("BATCHTEMPLATECOLUMN", col.CollectionName)
 
             Dim tmpColl As New List(Of DataForms.DataFormItem)
-            tmpList = String.Empty
             Dim Idx As String = Nothing
             Dim ColDicVal As Integer
 
@@ -830,7 +819,6 @@ Private Function MapFields(ByVal BatchList As List(Of String)) As DataForms.Data
                 End If
 
                 newfld.SetValue("INDEX", ColDicVal)
-                tmpList = tmpList & vbCr & fld
                 tmpColl.Add(newfld)
 
             Next
@@ -853,10 +841,8 @@ End Function
 ''' </summary>
 Private Sub BusinessProcessCallback(ByVal result As IAsyncResult)
 
-    Dim Response As BusinessProcessLaunchReply = Nothing
-
     Try
-        Response = XSvc.EndBusinessProcessLaunch(result)
+        XSvc.EndBusinessProcessLaunch(result)
     Catch Ex As Exception
     End Try
 
@@ -961,13 +947,6 @@ Private Sub LaunchBusinessProcess(ByVal processID As String, ByVal parameterSetI
     info.request.ClientAppInfo = New ClientAppInfoHeader With {.ClientAppName = appName, .REDatabaseToUse = dbName}
     XSvc.BeginBusinessProcessLaunch(info.request, AddressOf BusinessProcessCallback, info)
 End Sub
-#End Region
-
-#Region " Columns "
-#End Region
-
-#Region " Rows "
-
 #End Region
 
 End Class

@@ -694,17 +694,13 @@ Friend Sub New(ByVal reply As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRe
             obj = Nothing
             fv = Nothing
             ' IMPORTFILECLIENT and IMPORTFILESERVER are read from the raw field value. A null or
-            ' DBNull value leaves the property unchanged, and a non-string value goes through
+            ' DBNull value leaves the property unchanged, and any other value goes through
             ' CType.
             If dfi.TryGetValue("IMPORTFILECLIENT", fv) Then
                 If fv IsNot Nothing Then
                     obj = fv.Value
                     If obj IsNot Nothing AndAlso obj IsNot DBNull.Value Then
-                        If TypeOf obj Is string Then
-                            Me.IMPORTFILECLIENT = CType(obj, string)  
-                        Else
-                            Me.IMPORTFILECLIENT = CType(obj, String)
-                        End If
+                        Me.IMPORTFILECLIENT = CType(obj, String)
                     End If
                 End If
             End If
@@ -720,11 +716,7 @@ Friend Sub New(ByVal reply As Blackbaud.AppFx.WebAPI.ServiceProxy.DataFormLoadRe
                   If fv IsNot Nothing Then
                       obj = fv.Value
                       If obj IsNot Nothing AndAlso obj IsNot DBNull.Value Then
-                          If TypeOf obj Is string Then
-                              Me.IMPORTFILESERVER = CType(obj, string)  
-                          Else
-                              Me.IMPORTFILESERVER = CType(obj, String)
-                          End If
+                          Me.IMPORTFILESERVER = CType(obj, String)
                       End If
                   End If
               End If

@@ -1,5 +1,5 @@
 ' Does what the desktop program does through COM: creates FirstClassLibrary.RPIClass, connects,
-' and calls each job, printing each result and each ByRef output.
+' and calls each public method, printing each result and each ByRef output.
 ' Usage: Example.exe URL USER PASSWORD DATABASE TEMPLATENAME FIELDS IMPORTFILE [XMLFILE XSDFILE]
 ' FIELDS is caret-separated, for example KEYNAME^LOOKUP_ID.
 Module Program

@@ -1,7 +1,7 @@
 Imports Blackbaud.AppFx.XmlTypes.DataForms
 
 ''' <summary>
-''' RPIClass's connection and batch template jobs, called as the COM client calls them, against
+''' RPIClass's connection and batch template methods, called as the COM client calls them, against
 ''' the in-process stand-in.
 ''' </summary>
 Public Class RPIClassTests
